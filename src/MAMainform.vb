@@ -249,6 +249,8 @@ Public Class MAMainform
             ' This constructor overwrites an existing file and writes UTF-8 without a byte order
             ' mark.
             objWriter = New System.IO.StreamWriter(gFileName)
+            ' Lines end in CR LF on every platform, as the open command reads them.
+            objWriter.NewLine = vbCrLf
 
             'Write out the header
             For Each key In gOldMapHeader 'Header copy

@@ -184,9 +184,10 @@ Module Base
 
         ' Texture names must be built first, because LoadTexturesFromWADS does nothing while the
         ' name list is empty.
+        ' The textures are loaded before the lists are filled, so the previews shown find them.
         Call BuildTextureNameArray()
-        Call PopulateListBoxes()
         Call LoadTexturesFromWADS()
+        Call PopulateListBoxes()
 
         gBaseform.RadioButton1.Checked = True
         gBaseform.RadioButton4.Checked = True
@@ -245,6 +246,9 @@ Module Base
 
         'Reset map opened flag.
         gFileOpened = False
+
+        'Reset the header copy of the file.
+        gOldMapHeader.Clear()
 
         'Reset hash collections.  This cuts all strings from UI listboxes.
         gHashPointClassNames.Clear()

@@ -74,11 +74,11 @@ Public Module Helpers
 
     ''' <summary>
     ''' Clears what the program holds in its shared fields, then runs Initialize as Startup does in
-    ''' a new working folder holding the given mapfool.cfg lines. Returns that folder.
+    ''' a new working folder holding the given mapfool.cfg lines (none: no file). Returns that folder.
     ''' </summary>
     Public Function Start(ByVal ParamArray cfgLines() As String) As String
         Dim sFolder As String = NewFolder()
-        IO.File.WriteAllLines(IO.Path.Combine(sFolder, "mapfool.cfg"), cfgLines)
+        If cfgLines.Length > 0 Then IO.File.WriteAllLines(IO.Path.Combine(sFolder, "mapfool.cfg"), cfgLines)
         IO.Directory.SetCurrentDirectory(sFolder)
         gMapHeader.Clear()
         gOldMapHeader.Clear()
@@ -92,6 +92,7 @@ Public Module Helpers
         gMaterialsrcPath = Nothing
         Base.PurgeGlobalData()
         Main.TabControl1.SelectedIndex = 0
+        Main.Show()
         Answer(Sub() Main.Initialize())
         Return sFolder
     End Function

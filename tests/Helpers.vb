@@ -13,24 +13,38 @@ Public Module Helpers
         End Get
     End Property
 
+    Private active As Integer
+
     ''' <summary>
     ''' Runs click; every modal form that opens meanwhile gets the next reply (a form left over gets
-    ''' Cancel), and its message or title is noted in Seen.
+    ''' Cancel), and its message or title is added to Seen. Within a reply, a nested call answers
+    ''' the forms that open meanwhile. A reply's failure is thrown once click returns.
     ''' </summary>
     Public Sub Answer(ByVal click As Action, ByVal ParamArray replies() As Action(Of Form))
         Dim queue As New Queue(Of Action(Of Form))(replies)
-        Dim handled As New List(Of Form)
-        Seen.Clear()
+        Dim handled As List(Of Form) = Application.OpenForms.Cast(Of Form).ToList()
+        Dim failures As New List(Of Exception)
+        active += 1
+        Dim level As Integer = active
+        If level = 1 Then Seen.Clear()
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick,
             Sub()
+                If level <> active Then Return
                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                     If f.Modal AndAlso f.Visible AndAlso Not handled.Contains(f) Then
                         handled.Add(f)
                         Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                         Seen.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
                         Dim reply As Action(Of Form) = If(queue.Count > 0, queue.Dequeue(), Sub(x) x.DialogResult = Windows.Forms.DialogResult.Cancel)
-                        f.BeginInvoke(New Action(Sub() reply(f)))
+                        f.BeginInvoke(New Action(Sub()
+                                                     Try
+                                                         reply(f)
+                                                     Catch ex As Exception
+                                                         failures.Add(ex)
+                                                         f.DialogResult = Windows.Forms.DialogResult.Cancel
+                                                     End Try
+                                                 End Sub))
                     End If
                 Next
             End Sub
@@ -40,7 +54,9 @@ Public Module Helpers
         Finally
             timer.Stop()
             timer.Dispose()
+            active = level - 1
         End Try
+        If failures.Count > 0 Then Throw New Exception("A reply failed; dialogs seen: " & String.Join(" | ", Seen), failures(0))
     End Sub
 
     ''' <summary>Presses the button whose text is given, at any depth of the dialog.</summary>

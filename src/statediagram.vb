@@ -841,7 +841,9 @@ Public Class statediagram
 
 
     Private Sub CopyButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyButton.Click
-        RichTextBox1.SelectAll()
+        ' Select(0, TextLength) selects the whole report as SelectAll does; under Mono SelectAll
+        ' leaves the selection empty, so nothing was copied.
+        RichTextBox1.Select(0, RichTextBox1.TextLength)
         RichTextBox1.Copy()
         ' Collapses the selection so the whole report does not stay highlighted after copying.
         RichTextBox1.Select(0, 0)

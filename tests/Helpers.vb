@@ -108,6 +108,7 @@ Public Module Helpers
         gMaterialsrcPath = Nothing
         Base.PurgeGlobalData()
         Main.TabControl1.SelectedIndex = 0
+        Main.MenuItem12.Enabled = False
         Main.Show()
         Answer(Sub() Main.Initialize())
         Return sFolder

@@ -14,6 +14,7 @@ Public Module Helpers
     End Property
 
     Private active As Integer
+    Private guard As Timer
 
     ''' <summary>
     ''' Runs click; every modal form that opens meanwhile gets the next reply (a form left over gets
@@ -107,6 +108,16 @@ Public Module Helpers
         gVTEXPath = Nothing
         gMaterialsrcPath = Nothing
         Base.PurgeGlobalData()
+        ' A dialog that opens outside Answer, as when a test breaks, is closed rather than left to hang.
+        If guard IsNot Nothing Then guard.Dispose()
+        guard = New Timer With {.Interval = 200}
+        AddHandler guard.Tick, Sub()
+                                   If active > 0 Then Return
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal AndAlso x.Visible).ToList()
+                                       f.DialogResult = Windows.Forms.DialogResult.Cancel
+                                   Next
+                               End Sub
+        guard.Start()
         Main.TabControl1.SelectedIndex = 0
         Main.MenuItem12.Enabled = False
         Main.Show()

@@ -5,18 +5,18 @@ Public Class EntityTests
         Return list.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray()
     End Function
 
-    Private Function OpenSample() As String
-        Dim sFolder As String = NewFolder()
-        Dim sWad As String = WriteWad(IO.Path.Combine(sFolder, "base.wad"), "WALL", "DOOR", "CRATE")
-        Start(Cfg, "wadpath=" & sWad)
-        OpenMap(sFolder, SampleMap)
-        Assert.Equal({"Open"}, Seen)
-        Return sFolder
+    ''' <summary>The reply to Export Selected as .tga: export into the folder, then Done.</summary>
+    Private Function ExportInto(ByVal sFolder As String) As Action(Of Form)
+        Return Sub(f)
+                   CType(f, ExportTGA).TGAPathTextBox.Text = Win(sFolder)
+                   Press("Proceed!")(f)
+                   Press("Done")(f)
+               End Sub
     End Function
 
     <Fact>
     Public Sub PointEntitiesTabListsClassesEntitiesKeysAndDeletes()
-        OpenSample()
+        OpenSample("WALL", "DOOR", "CRATE")
         Main.TabControl1.SelectedIndex = 2
         Main.EntityListBox.SelectedIndex = 1
         Assert.Equal({"light (lamp)", "light"}, Items(Main.EntitiesOfTypeListBox))
@@ -37,7 +37,7 @@ Public Class EntityTests
 
     <Fact>
     Public Sub BrushEntitiesTabListsTexturesSortsPreviewsExportsAndDeletes()
-        Dim sFolder As String = OpenSample()
+        Dim sFolder As String = OpenSample("WALL", "DOOR", "CRATE")
         Main.TabControl1.SelectedIndex = 1
         Assert.Equal({"func_door (door1)"}, Items(Main.BrushEntityOfTypeListBox))
         Assert.Equal({"classname = func_door", "targetname = door1"}, Items(Main.BrushKeyValuesListBox))
@@ -50,12 +50,7 @@ Public Class EntityTests
         Assert.Equal("DOOR (16x16) in: base.wad", Main.BEImageLabel.Text)
         Assert.Equal(16, Main.EntityTexturePictureBox.Image.Width)
 
-        Answer(Sub() Main.BrushExportTGAButton.PerformClick(),
-               Sub(f)
-                   CType(f, ExportTGA).TGAPathTextBox.Text = Win(sFolder)
-                   Press("Proceed!")(f)
-                   Press("Done")(f)
-               End Sub, Press("OK"))
+        Answer(Sub() Main.BrushExportTGAButton.PerformClick(), ExportInto(sFolder), Press("OK"))
         Assert.Equal({"Export this texture to .tga", "Texture successfully exported."}, Seen)
         Assert.True(IO.File.Exists(IO.Path.Combine(sFolder, "DOOR.tga")))
 
@@ -72,7 +67,7 @@ Public Class EntityTests
 
     <Fact>
     Public Sub WorldBrushesTabListsKeysTexturesSortsPreviewsAndExports()
-        Dim sFolder As String = OpenSample()
+        Dim sFolder As String = OpenSample("WALL", "DOOR", "CRATE")
         Main.TabControl1.SelectedIndex = 3
         Assert.Equal({"CRATE (3 faces)", "FLOOR (1 faces)", "SKY (1 faces)", "WALL (3 faces)"}, Items(Main.WorldTextureListBox))
         Assert.Equal("CRATE (16x16) in: base.wad", Main.ImageDataLabel.Text)
@@ -86,12 +81,7 @@ Public Class EntityTests
         Answer(Sub() Main.WorldExportTGAButton.PerformClick(), Press("OK"))
         Assert.Equal({"This texture is not contained in the loaded .wad files."}, Seen)
         Main.WorldTextureListBox.SelectedIndex = 0
-        Answer(Sub() Main.WorldExportTGAButton.PerformClick(),
-               Sub(f)
-                   CType(f, ExportTGA).TGAPathTextBox.Text = Win(sFolder)
-                   Press("Proceed!")(f)
-                   Press("Done")(f)
-               End Sub, Press("OK"))
+        Answer(Sub() Main.WorldExportTGAButton.PerformClick(), ExportInto(sFolder), Press("OK"))
         Assert.Equal("Texture successfully exported.", Seen.Last())
         Assert.True(IO.File.Exists(IO.Path.Combine(sFolder, "WALL.tga")))
     End Sub

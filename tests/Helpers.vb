@@ -164,6 +164,15 @@ Public Module Helpers
         Return sFile
     End Function
 
+    ''' <summary>Starts with a WAD of the given textures in mapfool.cfg and opens the sample map; returns the folder.</summary>
+    Public Function OpenSample(ByVal ParamArray wadNames() As String) As String
+        Dim sFolder As String = NewFolder()
+        Start(Cfg, "wadpath=" & WriteWad(IO.Path.Combine(sFolder, "base.wad"), wadNames))
+        OpenMap(sFolder, SampleMap)
+        Assert.Equal({"Open"}, Seen)
+        Return sFolder
+    End Function
+
     ''' <summary>
     ''' Writes a WAD3 file holding 16x16 textures of the given names; texture i has pixels of
     ''' palette index (x + y + i) Mod 256 and a palette whose entry n is (n, 255 - n, n \ 2).

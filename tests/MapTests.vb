@@ -3,12 +3,7 @@ Public Class MapTests
 
     <Fact>
     Public Sub OpenReadsTheMapIntoPreviewTabsAndTextures()
-        Dim sFolder As String = NewFolder()
-        Dim sWad As String = WriteWad(IO.Path.Combine(sFolder, "base.wad"), "WALL", "DOOR", "OTHER")
-        Start(Cfg, "wadpath=" & sWad)
-        OpenMap(sFolder, SampleMap)
-
-        Assert.Equal(1, Seen.Count)
+        OpenSample("WALL", "DOOR", "OTHER")
         Assert.StartsWith("// Saved by an editor" & vbLf & "//This map file modified by MAPFool", Main.PreviewFileTextBox.Text)
         Assert.Equal({"info_player_start : 1", "light : 2"}, Main.EntityListBox.Items.Cast(Of String))
         Assert.Equal({"func_door : 1", "func_wall : 1"}, Main.BrushEntityListBox.Items.Cast(Of String))

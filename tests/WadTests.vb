@@ -105,10 +105,7 @@ Public Class WadTests
 
     <Fact>
     Public Sub ExportTexturesWritesEveryTextureFoundInTheWads()
-        Dim sFolder As String = NewFolder()
-        Dim sWad As String = WriteWad(IO.Path.Combine(sFolder, "base.wad"), "WALL", "DOOR", "CRATE")
-        Start(Cfg, "wadpath=" & sWad)
-        OpenMap(sFolder, SampleMap)
+        Dim sFolder As String = OpenSample("WALL", "DOOR", "CRATE")
         Dim sOut As String = IO.Path.Combine(sFolder, "out")
         IO.Directory.CreateDirectory(sOut)
         IO.File.WriteAllText(IO.Path.Combine(sOut, "wall.tga"), "old")

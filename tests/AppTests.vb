@@ -12,8 +12,6 @@ Public Class AppTests
     <DllImport("libc")> Private Shared Function close(ByVal fd As Integer) As Integer
     End Function
 
-    Private Shared ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
-
     <Fact>
     Public Sub AboutShowsTheVersionAndItsLinkStartsTheBrowser()
         Start(Cfg)

@@ -13,6 +13,9 @@ Public Module Helpers
         End Get
     End Property
 
+    ''' <summary>The project's root folder, four levels above the test assembly's build folder.</summary>
+    Public ReadOnly Root As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+
     Private active As Integer
     Private guard As Timer
 
@@ -98,7 +101,6 @@ Public Module Helpers
         If cfgLines.Length > 0 Then IO.File.WriteAllLines(IO.Path.Combine(sFolder, "mapfool.cfg"), cfgLines)
         IO.Directory.SetCurrentDirectory(sFolder)
         gMapHeader.Clear()
-        gOldMapHeader.Clear()
         gEngineTextures.Clear()
         gConfigFileHeader.Clear()
         gObsoleteTextures.Clear()

@@ -129,7 +129,7 @@ Public Class ToolTests
         gWAD.SaveTGA("wall", IO.Path.Combine(sWalls, "wall.tga"))
         gWAD.SaveTGA("door", IO.Path.Combine(sWalls, "door.tga"))
         IO.File.WriteAllBytes(IO.Path.Combine(sWalls, "odd.tga"), {0, 0, 2, 0, 0, 0, 0, 0, 0, 0, 0, 0, 20, 0, 16, 0, 24, 0})
-        gVTEXPath = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/vtex/bin/Debug/net48/vtex.exe"))
+        gVTEXPath = IO.Path.Combine(Root, "stubs", "vtex", "bin", "Debug", "net48", "vtex.exe")
         gMaterialsrcPath = Win(sWalls)
 
         Dim rows As String = "", label As String = ""

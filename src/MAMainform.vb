@@ -768,8 +768,8 @@ Public Class MAMainform
         Dim iResult As Integer
         Dim richTextSearchType As RichTextBoxFinds = SetSearchMode()
 
-        ' Find returns -1 when there is no match.
-        iResult = PreviewFileTextBox.Find(FindTextBox.Text, 0, richTextSearchType)
+        ' Find returns -1 when there is no match; an empty search text counts as no match.
+        iResult = If(FindTextBox.Text = "", -1, PreviewFileTextBox.Find(FindTextBox.Text, 0, richTextSearchType))
 
         If iResult = -1 Then
             MsgBox("Word not found", MsgBoxStyle.OKOnly, "MAPFool")

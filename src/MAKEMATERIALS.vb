@@ -30,8 +30,8 @@ Public Class makematerials
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim sSourcePath As String = TGAPathBox.Text
         Dim sDestPath As String = VMTDestTextBox.Text
-        Dim aSourceFolder() As String = sSourcePath.Split("\")
-        Dim aDestFolder() As String = sDestPath.Split("\")
+        Dim aSourceFolder() As String = sSourcePath.Split("\"c, "/"c)
+        Dim aDestFolder() As String = sDestPath.Split("\"c, "/"c)
         Dim gameinfoExists As Boolean = False
         Dim ix As Integer
         ' The search starts from the first two path segments, so the source path needs at least

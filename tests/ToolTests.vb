@@ -121,15 +121,8 @@ Public Class ToolTests
     <Fact>
     Public Sub MakeMaterialsCompilesThePowerOfTwoTgaFilesAndWritesVmtFiles()
         Dim sFolder As String = Start(Cfg)
-        Dim sWalls As String = IO.Path.Combine(sFolder, "mod", "materialsrc", "walls")
-        IO.Directory.CreateDirectory(sWalls)
-        IO.File.WriteAllText(IO.Path.Combine(sFolder, "mod", "gameinfo.txt"), "")
-        gTextureNames.AddRange({"wall", "door"})
-        gWAD.LoadTexturesFromWAD(WriteWad(IO.Path.Combine(sFolder, "a.wad"), "WALL", "DOOR"))
-        gWAD.SaveTGA("wall", IO.Path.Combine(sWalls, "wall.tga"))
-        gWAD.SaveTGA("door", IO.Path.Combine(sWalls, "door.tga"))
+        Dim sWalls As String = MaterialsrcWalls(sFolder, "wall", "door")
         IO.File.WriteAllBytes(IO.Path.Combine(sWalls, "odd.tga"), {0, 0, 2, 0, 0, 0, 0, 0, 0, 0, 0, 0, 20, 0, 16, 0, 24, 0})
-        gVTEXPath = IO.Path.Combine(Root, "stubs", "vtex", "bin", "Debug", "net48", "vtex.exe")
         gMaterialsrcPath = Win(sWalls)
 
         Dim rows As String = "", label As String = ""
@@ -152,5 +145,33 @@ Public Class ToolTests
         Assert.Equal(New Byte() {86, 84, 70, 0, 7, 0, 0, 0, 2, 0, 0, 0, 80, 0, 0, 0, 16, 0, 16, 0}, vtf.Take(20))
         Assert.Equal(80 + 512, vtf.Length)
     End Sub
+
+    <Fact>
+    Public Sub MakeMaterialsTakesAFolderWithSlashes()
+        Dim sFolder As String = Start(Cfg)
+        gMaterialsrcPath = MaterialsrcWalls(sFolder, "wall")
+        Answer(Sub() Main.MenuItem13.PerformClick(),
+               Sub(f)
+                   CType(f, makematerials).Button1.PerformClick()
+                   CType(f, makematerials).Button2.PerformClick()
+               End Sub)
+        Dim sMaterials As String = IO.Path.Combine(sFolder, "mod", "materials", "walls")
+        Assert.True(IO.File.Exists(IO.Path.Combine(sMaterials, "wall.vtf")))
+        Assert.Contains("""$baseTexture"" ""walls/wall""", IO.File.ReadAllText(IO.Path.Combine(sMaterials, "wall.vmt")))
+    End Sub
+
+    ''' <summary>Makes mod/gameinfo.txt and a .tga for each texture in mod/materialsrc/walls, points vtex.exe at the stand-in, and returns the folder.</summary>
+    Private Function MaterialsrcWalls(ByVal sFolder As String, ByVal ParamArray names() As String) As String
+        Dim sWalls As String = IO.Path.Combine(sFolder, "mod", "materialsrc", "walls")
+        IO.Directory.CreateDirectory(sWalls)
+        IO.File.WriteAllText(IO.Path.Combine(sFolder, "mod", "gameinfo.txt"), "")
+        gTextureNames.AddRange(names)
+        gWAD.LoadTexturesFromWAD(WriteWad(IO.Path.Combine(sFolder, "a.wad"), names.Select(Function(n) n.ToUpper()).ToArray()))
+        For Each n As String In names
+            gWAD.SaveTGA(n, IO.Path.Combine(sWalls, n & ".tga"))
+        Next
+        gVTEXPath = IO.Path.Combine(Root, "stubs", "vtex", "bin", "Debug", "net48", "vtex.exe")
+        Return sWalls
+    End Function
 
 End Class

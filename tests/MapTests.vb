@@ -113,13 +113,7 @@ Public Class MapTests
         Main.WholeWordCheckBox.Checked = False
         Main.FindButton.PerformClick()
         Assert.Equal(preview.IndexOf("""light"""), Main.PreviewFileTextBox.SelectionStart - 1)
-    End Sub
 
-    <Fact>
-    Public Sub FindWithAnEmptyFieldSaysWordNotFound()
-        Dim sFolder As String = Start(Cfg)
-        OpenMap(sFolder, SampleMap)
-        Dim preview As String = Main.PreviewFileTextBox.Text
         Main.FindTextBox.Text = ""
         Answer(Sub() Main.FindButton.PerformClick(), Press("OK"))
         Assert.Equal({"Word not found"}, Seen)

@@ -20,9 +20,9 @@ Public Module Helpers
     Private guard As Timer
 
     ''' <summary>
-    ''' Runs click; every modal form that opens meanwhile gets the next reply (a form left over gets
-    ''' Cancel), and its message or title is added to Seen. Within a reply, a nested call answers
-    ''' the forms that open meanwhile. A reply's failure is thrown once click returns.
+    ''' Runs click; every modal form that opens meanwhile gets the next reply (a form left over, or
+    ''' left open by its reply, gets Cancel), and its message or title is added to Seen. Within a
+    ''' reply, a nested call answers the forms that open meanwhile. A reply's failure is thrown once click returns.
     ''' </summary>
     Public Sub Answer(ByVal click As Action, ByVal ParamArray replies() As Action(Of Form))
         Dim queue As New Queue(Of Action(Of Form))(replies)
@@ -44,6 +44,8 @@ Public Module Helpers
                         f.BeginInvoke(New Action(Sub()
                                                      Try
                                                          reply(f)
+                                                         ' A form that its reply left open is closed, so a broken job can't hang.
+                                                         If f.Visible AndAlso f.DialogResult = Windows.Forms.DialogResult.None Then f.DialogResult = Windows.Forms.DialogResult.Cancel
                                                      Catch ex As Exception
                                                          failures.Add(ex)
                                                          f.DialogResult = Windows.Forms.DialogResult.Cancel

@@ -70,8 +70,8 @@ Public Class statediagram
                         'targets #1
 
                         Case "target", "killtarget", "TriggerTarget", "changetarget", "firetarget", "m_iszNewTarget", "m_iszAltTarget"
-                            ' Empty values are collected too; mTargetNames holds every name any
-                            ' entity refers to.
+                            ' mTargetNames holds every name any entity refers to; the empty name
+                            ' is dropped after this loop.
                             If mTargetNames.Contains(sData) = False Then mTargetNames.Add(sData)
                         'target #2
                         Case "message"
@@ -98,6 +98,8 @@ Public Class statediagram
                 Next
             Next
 
+            ' An empty value names no entity, so unnamed entities do not count as targeted.
+            mTargetNames.Remove("")
             'So now mTargetNames is an array of targetnames, killtargetnames, etc... 
 
             ' So go thru every entity
@@ -241,7 +243,9 @@ Public Class statediagram
 
                         sAction = ", " + CStr(whereused.iSequence)
 
-                        If statearray(sKey).indexof(sAction) = -1 Then
+                        ' The list is wrapped in ", " and "," so whole numbers are compared,
+                        ' the first one included.
+                        If (", " & statearray(sKey) & ",").IndexOf(sAction & ",") = -1 Then
                             statearray(sKey) &= sAction
                         End If
 
@@ -290,14 +294,14 @@ Public Class statediagram
             Next
 
         Catch exc As CancelException
-            mypleasehold.Hide()
+            mypleasehold.Close()
             MsgBox(exc.Message)
             Me.Enabled = True
             Exit Sub
 
         End Try
         Me.Enabled = True
-        mypleasehold.Hide()
+        mypleasehold.Close()
     End Sub
 
     'This sub will do a lot of recursion - for every class that could possibly begin a sequence
@@ -361,7 +365,7 @@ Public Class statediagram
                     entity.GetPropertyByIndex(iIndex, sKey, sData)
                     ' In a multi_manager, every other key is the name of a target and its value is
                     ' the delay before firing it.
-                    If sKey <> "origin" And sKey <> "classname" And sKey <> "targetname" And sKey <> "master" Then
+                    If sKey <> "origin" And sKey <> "classname" And sKey <> "targetname" And sKey <> "master" And sKey <> "spawnflags" Then
                         arKeys.Add(sKey)
                         arValues.Add(sData)
                     End If
@@ -373,10 +377,10 @@ Public Class statediagram
                 Do
                     bSortDone = True
                     For iIndex = 0 To arValues.Count - 2
-                        ' Every kept multi_manager value must convert with CSng, because the
-                        ' bubble sort orders the fired names by delay, lowest first. For example,
-                        ' {b:"2.5", a:"0"} becomes a then b.
-                        If CSng(arValues(iIndex)) > CSng(arValues(iIndex + 1)) Then
+                        ' The bubble sort orders the fired names by delay, lowest first; Val reads
+                        ' an empty or non-numeric value as 0. For example, {b:"2.5", a:"0"}
+                        ' becomes a then b.
+                        If Val(arValues(iIndex)) > Val(arValues(iIndex + 1)) Then
                             bSortDone = False
                             sTempValue = CStr(arValues(iIndex))
                             sTempName = CStr(arKeys(iIndex))
@@ -663,6 +667,8 @@ Public Class statediagram
                         'This case is for func_rotating orginal class name entries that show as actions
 
                         Case "func_rotating"
+                            ' The message is its sound, so it is not followed as a target below.
+                            singlemessage = ""
 
                         Case "ambient_generic"
                             'plays a wav
@@ -722,12 +728,12 @@ Public Class statediagram
                     If sData <> "" Then Return True
 
                 Case "message"
-                    ' Returns False as soon as a "message" key is met on one of these classes,
-                    ' without checking the properties after it.
+                    ' On these classes the message is text or a sound, so it is skipped and the
+                    ' properties after it are still checked.
                     Select Case entity.GetClassName
                         'target #2
                         Case "ambient_generic", "speaker", "func_rotating", "trigger_once", "game_text"
-                            Return False
+                            Continue For
                         Case Else
                             If sData <> "" Then Return True
                     End Select

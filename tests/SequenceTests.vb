@@ -63,6 +63,15 @@ Public Class SequenceTests
             "",
             "Unable to determine where the following named entities were used in any sequences:",
             "func_door door1", ""}), Report(Sub(d) Return))
+
+        ' An empty target elsewhere leaves an unnamed entity that fires something a start, and
+        ' empty or non-numeric multi_manager delays are read as 0.
+        OpenMap(Start(Cfg), MapOf(Entity("classname", "info_target", "target", ""),
+                                  Entity("classname", "func_button", "target", "mm2"),
+                                  Entity("classname", "multi_manager", "targetname", "mm2", "a", "", "b", "x", "c", "0")))
+        Dim sText As String = Report(Sub(d) Return)
+        Assert.Contains("func_button (no targetname) fires mm2" & vbLf & "     multi_manager mm2 () fires a after  seconds" & vbLf, sText)
+        Assert.Contains("fires b after x seconds" & vbLf & "     multi_manager mm2 () fires c after 0 seconds", sText)
     End Sub
 
     <Fact>

@@ -28,7 +28,8 @@ Public Class CBrush
 
     ' replaces the entire brush with a new set
     Public Function SetAllFacets(ByVal facets As ArrayList) As Object
-        m_BrushData.Clear()
+        ' The brush's own list, passed back from GetAllFacets, is kept rather than cleared.
+        If facets IsNot m_BrushData Then m_BrushData.Clear()
         ' From here the brush keeps the caller's list itself, so later edits to that list change
         ' the brush.
         m_BrushData = facets
@@ -98,10 +99,10 @@ Public Class CBrush
     End Sub
 
     ''' <summary>
-    ''' The name starts one character after the third ")" and ends at the next space. For example,
-    ''' "( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) wall 0 0 0 1 1" gives "wall". An out-of-range index returns
-    ''' "". Reaching the last character first returns "corrupt brush", so the name must be followed
-    ''' by a space.
+    ''' The name starts after the space(s) following the third ")" and ends at the next space. For
+    ''' example, "( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) wall 0 0 0 1 1" gives "wall". An out-of-range index
+    ''' returns "". Reaching the last character first returns "corrupt brush", so the name must be
+    ''' followed by a space.
     ''' </summary>
     Public Function GetFacetTexture(ByVal iIndex As Integer) As String
         Dim bDone As Boolean
@@ -130,6 +131,10 @@ Public Class CBrush
 
         ' strip the next part up the name = white space
         i = i + 1 ' (next position should be white space)
+        ' Further spaces before the name are skipped, so ")  wall" also gives "wall".
+        Do While i < temp_length - 1 AndAlso sFacetString.Substring(i, 1) = " "
+            i = i + 1
+        Loop
         Dim j As Integer
         j = i
         Do

@@ -85,9 +85,10 @@ Public Class CMapEntity
         Dim i As Integer = 0
         Dim iMax As Integer = m_PropertyNames.Count
 
-        If iMax <> 0 Then iMax = iMax - 1
+        iMax = iMax - 1
 
-        ' Arrays run from 0 to iMax, e.g. 3 properties give indices 0 to 2.
+        ' Arrays run from 0 to iMax, e.g. 3 properties give indices 0 to 2, and none gives empty
+        ' arrays.
         ReDim keyArray(iMax)
         ReDim valArray(iMax)
         For i = 0 To iMax

@@ -75,7 +75,7 @@ Public Class ConvertEntities
             xSelectedIndex = CheckedListBox1.SelectedIndex
             ' Element 0 is taken as the dictionary key and must match the text added before " with
             ' ".
-            xSegments = CheckedListBox1.SelectedItem.Split(" with ")
+            xSegments = CheckedListBox1.SelectedItem.Split({" with "}, StringSplitOptions.None)
 
             If MAMainform.gObsoleteTextures.ContainsKey(xSegments(0)) Then MAMainform.gObsoleteTextures.Remove(xSegments(0))
 

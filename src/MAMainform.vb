@@ -785,8 +785,8 @@ Public Class MAMainform
         Dim iResult As Integer
         Dim richTextSearchType As RichTextBoxFinds = SetSearchMode()
 
-        'Search for the next occurance by starting 2 characters after the start of the last found result
-        iResult = PreviewFileTextBox.Find(FindTextBox.Text, PreviewFileTextBox.SelectionStart + 2, richTextSearchType)
+        'Search for the next occurance by starting 1 character after the start of the last found result
+        iResult = PreviewFileTextBox.Find(FindTextBox.Text, PreviewFileTextBox.SelectionStart + 1, richTextSearchType)
 
         If iResult = -1 Then
             FindNextButton.Enabled = False
@@ -889,6 +889,10 @@ Public Class MAMainform
             EntitiesOfTypeListBox.SelectedIndex = 0
             ' This is the first row's entity key, not the row number.
             gCurrentPointEntity = gEntitiesOfType(0)
+        Else
+            ' No entity of this class is listed, so there is none to show.
+            KeyValuesListBox.Items.Clear()
+            Exit Sub
         End If
 
         PopulateKeyValuesListBox(gCurrentPointEntity)
@@ -1144,6 +1148,8 @@ Public Class MAMainform
         Else
             BrushKeyValuesListBox.Items.Clear()
             BrushListBox.Items.Clear()
+            ' No entity of this class is listed, so there is none to show.
+            Exit Sub
         End If
 
         gCurrentBrushEntity = gBrushEntitiesOfType(0)

@@ -63,6 +63,14 @@ Public Class EntityTests
         Assert.Empty(Main.BrushEntityListBox.Items)
         Assert.Equal("No brush entities!", Main.BEImageLabel.Text)
         Assert.Equal(3, gHashMapEntities.Count)
+
+        ' A class name with a space is listed, but the list's first word matches no entity.
+        OpenMap(sFolder, String.Join(vbCrLf, {"{", """classname"" ""worldspawn""", Brush("WALL"), "}", "{", """classname"" ""func wall""", Brush("WALL"), "}", "{", """classname"" ""my light""", "}", ""}))
+        Assert.Equal({"func wall : 1"}, Items(Main.BrushEntityListBox))
+        Assert.Empty(Main.BrushEntityOfTypeListBox.Items)
+        Assert.Empty(Main.BrushKeyValuesListBox.Items)
+        Assert.Equal({"my light : 1"}, Items(Main.EntityListBox))
+        Assert.Empty(Main.KeyValuesListBox.Items)
     End Sub
 
     <Fact>

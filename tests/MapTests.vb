@@ -52,6 +52,12 @@ Public Class MapTests
         Assert.Equal(0, gHashMapEntities.Count)
         Assert.Equal(0, gWorldSpawn.BrushCount)
         Assert.Equal(0, Main.WorldTextureListBox.Items.Count)
+        ' The emptied worldspawn has no keys; the preview still builds.
+        Answer(Sub() Main.MenuItem11.PerformClick(), Sub(f)
+                                                         CType(f, TexturePath).TextBox1.Text = "tex"
+                                                         Press("Ok")(f)
+                                                     End Sub)
+        Assert.Contains("-Added 'tex/'", Main.PreviewFileTextBox.Text)
     End Sub
 
     <Fact>

@@ -108,14 +108,17 @@ Public Class ToolTests
         b.AddFacet("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) WALL")
         b.AddFacet("( 0 0 0 ) ( 1 0 0 ) WALL 0 0")
         b.AddFacet("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) WALLTOP 0 0 0 1 1")
-        Assert.Equal({"WALL", "corrupt brush", "corrupt brush", "WALLTOP"}, b.GetAllFacetTextures().Cast(Of String))
-        Assert.Equal("", b.GetFacetTexture(4))
+        b.AddFacet("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 )  CRATE 0 0 0 1 1")
+        b.SetAllFacets(b.GetAllFacets())
+        Assert.Equal({"WALL", "corrupt brush", "corrupt brush", "WALLTOP", "CRATE"}, b.GetAllFacetTextures().Cast(Of String))
+        Assert.Equal("", b.GetFacetTexture(5))
         Assert.Equal("", b.GetFacetTexture(-1))
         b.ReplaceFacetTextures("WALL", "tools/x")
         Assert.Equal("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) tools/x [ 1 0 0 0 ] [ 0 -1 0 0 ] 0 1 1", b.GetAllFacets()(0))
         Assert.Equal("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) WALLTOP 0 0 0 1 1", b.GetAllFacets()(3))
         b.ReplaceFacetTextures("NEW")
         Assert.Equal("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 ) NEW 0 0 0 1 1", b.GetAllFacets()(3))
+        Assert.Equal("( 0 0 0 ) ( 1 0 0 ) ( 0 1 0 )  NEW 0 0 0 1 1", b.GetAllFacets()(4))
     End Sub
 
     <Fact>

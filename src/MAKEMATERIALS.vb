@@ -34,11 +34,11 @@ Public Class makematerials
         Dim aDestFolder() As String = sDestPath.Split("\"c, "/"c)
         Dim gameinfoExists As Boolean = False
         Dim ix As Integer
-        ' The search starts from the first two path segments, so the source path needs at least
-        ' two of them. Each deeper folder is tried in turn, and the first one holding gameinfo.txt
-        ' ends the search.
-        Dim sWorkingPath As String = aSourceFolder(0) & "\" & aSourceFolder(1)
-        For ix = 2 To aSourceFolder.Length - 1
+        ' The search starts from the first two path segments, so "D:\mod\materialsrc" tries
+        ' "D:\mod" first. Each deeper folder is tried in turn, and the first one holding
+        ' gameinfo.txt ends the search.
+        Dim sWorkingPath As String = aSourceFolder(0)
+        For ix = 1 To aSourceFolder.Length - 1
             sWorkingPath += "\" & aSourceFolder(ix)
             If Directory.Exists(sWorkingPath) AndAlso File.Exists(sWorkingPath & "\gameinfo.txt") Then
                 gameinfoExists = True
@@ -59,6 +59,7 @@ Public Class makematerials
         End If
         Button1.Enabled = False
         bRunning = True
+        bAbort = False
         Dim sVTEXPath As String = """" & MAMainform.gVTEXPath & """"
         ' This strips the text "vtex.exe" to get the compiler's folder, so gVTEXPath must end in
         ' exactly that spelling and case.
@@ -78,7 +79,7 @@ Public Class makematerials
             Next
         Next
         Dim ifilecount As Integer = tgalist.Count
-        If ifilecount = 0 Then Exit Sub
+        If ifilecount = 0 Then bRunning = False : Button1.Enabled = True : Exit Sub
         Dim ivbshowflag As AppWinStyle
         If CheckBox3.Checked Then
             ivbshowflag = AppWinStyle.NormalNoFocus
@@ -97,7 +98,7 @@ Public Class makematerials
                 sOptions = " -quiet"
             End If
             If bAbort Then Exit For
-            sWorkingPath = " -game """ & sWorkingPath & """"
+            Dim sGameOption As String = " -game """ & sWorkingPath & """"
             Dim tgafile As New FileInfo(tgalist(ix))
             Dim sfile As String = tgafile.Name
             ' This removes every occurrence of the extension text, so "wall.tga" gives "wall".
@@ -108,7 +109,7 @@ Public Class makematerials
                 Try
                     ' Shell waits at most 3000 ms. A longer compile keeps running while the loop
                     ' moves on to the next file.
-                    Shell(sVTEXPath & sOptions & " " & """" & tgalist(ix) & """", ivbshowflag, True, 3000)
+                    Shell(sVTEXPath & sOptions & sGameOption & " " & """" & tgalist(ix) & """", ivbshowflag, True, 3000)
                 Catch ex As Exception
                     MsgBox("Failed trying to run vtex.exe. error reported: " & ex.Message, , "MAPFool")
                     Exit For
@@ -118,7 +119,7 @@ Public Class makematerials
                 ' exists in the destination.
                 If Not File.Exists(sDestPath & "\" & sFileNoExt & ".vtf") Then
                     Try
-                        Shell(sVTEXPath & sOptions & " " & """" & tgalist(ix) & """", ivbshowflag, True, 3000)
+                        Shell(sVTEXPath & sOptions & sGameOption & " " & """" & tgalist(ix) & """", ivbshowflag, True, 3000)
                     Catch ex As Exception
                         MsgBox("Failed trying to run vtex.exe. error reported: " & ex.Message, , "MAPFool")
                         Exit For
@@ -225,7 +226,7 @@ Public Class makematerials
         Dim iWidth As Integer
         Dim iHeight As Integer
         If TGAFilesArray.Length = 0 Then
-            EligibleTextBox.Text = "No files found in folder."
+            GroupBox2.Text = "No files found in folder."
             Exit Sub
         End If
         Dim clr As New Color
@@ -241,7 +242,7 @@ Public Class makematerials
                 ' The TGA header keeps width and height as little-endian 16-bit values at offsets
                 ' 12 and 14. A short file stops the whole listing, so later files in the folder
                 ' are not shown.
-                If oFileStream.Length < 15 Then
+                If oFileStream.Length < 16 Then
                     MsgBox(TGAFilesArray(ix) & "is not a valid format file - header undersize.", , "MAPFool")
                     oReader.Close()
                     oFileStream.Close()

@@ -124,7 +124,7 @@ Public Class ToolTests
     <Fact>
     Public Sub MakeMaterialsCompilesThePowerOfTwoTgaFilesAndWritesVmtFiles()
         Dim sFolder As String = Start(Cfg)
-        Dim sWalls As String = MaterialsrcWalls(sFolder, "wall", "door")
+        Dim sWalls As String = MaterialsrcWalls(IO.Path.Combine(sFolder, "mod"), "wall", "door")
         IO.File.WriteAllBytes(IO.Path.Combine(sWalls, "odd.tga"), {0, 0, 2, 0, 0, 0, 0, 0, 0, 0, 0, 0, 20, 0, 16, 0, 24, 0})
         gMaterialsrcPath = Win(sWalls)
 
@@ -134,6 +134,7 @@ Public Class ToolTests
                    Dim dlg As makematerials = CType(f, makematerials)
                    rows = String.Join(",", dlg.EligibleTextBox.Items.Cast(Of ListViewItem).OrderBy(Function(r) r.Text).Select(Function(r) r.Text & " " & r.SubItems(1).Text & " " & r.SubItems(2).Text & " " & r.Checked & " " & r.ForeColor.Name))
                    dlg.ClearAllButton.PerformClick()
+                   dlg.Button1.PerformClick()
                    dlg.CheckAllButton.PerformClick()
                    dlg.Button1.PerformClick()
                    label = dlg.Label3.Text
@@ -149,27 +150,46 @@ Public Class ToolTests
         Assert.Equal(80 + 512, vtf.Length)
     End Sub
 
+    ''' <summary>The mod folder sits right under the file system root, as "D:\mod" does, and the first run is aborted.</summary>
     <Fact>
-    Public Sub MakeMaterialsTakesAFolderWithSlashes()
-        Dim sFolder As String = Start(Cfg)
-        gMaterialsrcPath = MaterialsrcWalls(sFolder, "wall")
-        Answer(Sub() Main.MenuItem13.PerformClick(),
-               Sub(f)
-                   CType(f, makematerials).Button1.PerformClick()
-                   CType(f, makematerials).Button2.PerformClick()
-               End Sub)
-        Dim sMaterials As String = IO.Path.Combine(sFolder, "mod", "materials", "walls")
-        Assert.True(IO.File.Exists(IO.Path.Combine(sMaterials, "wall.vtf")))
-        Assert.Contains("""$baseTexture"" ""walls/wall""", IO.File.ReadAllText(IO.Path.Combine(sMaterials, "wall.vmt")))
+    Public Sub MakeMaterialsTakesAFolderWithSlashesUnderTheRootAndRunsAgainAfterAbort()
+        Start(Cfg)
+        Dim sMod As String = "/mapfool-" & Guid.NewGuid().ToString("N")
+        Try
+            gMaterialsrcPath = MaterialsrcWalls(sMod, "wall")
+            Dim label As String = ""
+            Answer(Sub() Main.MenuItem13.PerformClick(),
+                   Sub(f)
+                       Dim dlg As makematerials = CType(f, makematerials)
+                       Dim abort As New Timer With {.Interval = 1}
+                       AddHandler abort.Tick, Sub()
+                                                  abort.Stop()
+                                                  dlg.Button2.PerformClick()
+                                              End Sub
+                       abort.Start()
+                       Threading.Thread.Sleep(50)
+                       dlg.Button1.PerformClick()
+                       label = dlg.Label3.Text
+                       dlg.CalculateDestPath(dlg.TGAPathBox.Text)
+                       dlg.Button1.PerformClick()
+                       dlg.Button2.PerformClick()
+                   End Sub)
+            Assert.Equal("Process aborted.", label)
+            Dim sMaterials As String = IO.Path.Combine(sMod, "materials", "walls")
+            Assert.True(IO.File.Exists(IO.Path.Combine(sMaterials, "wall.vtf")))
+            Assert.Contains("""$baseTexture"" ""walls/wall""", IO.File.ReadAllText(IO.Path.Combine(sMaterials, "wall.vmt")))
+        Finally
+            IO.Directory.Delete(sMod, True)
+        End Try
     End Sub
 
-    ''' <summary>Makes mod/gameinfo.txt and a .tga for each texture in mod/materialsrc/walls, points vtex.exe at the stand-in, and returns the folder.</summary>
-    Private Function MaterialsrcWalls(ByVal sFolder As String, ByVal ParamArray names() As String) As String
-        Dim sWalls As String = IO.Path.Combine(sFolder, "mod", "materialsrc", "walls")
+    ''' <summary>Makes gameinfo.txt and a .tga for each texture in materialsrc/walls of the mod folder, points vtex.exe at the stand-in, and returns the walls folder.</summary>
+    Private Function MaterialsrcWalls(ByVal sMod As String, ByVal ParamArray names() As String) As String
+        Dim sWalls As String = IO.Path.Combine(sMod, "materialsrc", "walls")
         IO.Directory.CreateDirectory(sWalls)
-        IO.File.WriteAllText(IO.Path.Combine(sFolder, "mod", "gameinfo.txt"), "")
+        IO.File.WriteAllText(IO.Path.Combine(sMod, "gameinfo.txt"), "")
         gTextureNames.AddRange(names)
-        gWAD.LoadTexturesFromWAD(WriteWad(IO.Path.Combine(sFolder, "a.wad"), names.Select(Function(n) n.ToUpper()).ToArray()))
+        gWAD.LoadTexturesFromWAD(WriteWad(IO.Path.Combine(sMod, "a.wad"), names.Select(Function(n) n.ToUpper()).ToArray()))
         For Each n As String In names
             gWAD.SaveTGA(n, IO.Path.Combine(sWalls, n & ".tga"))
         Next

@@ -1,7 +1,8 @@
 ' Stand-in for the Source SDK's texture compiler vtex.exe, which can't be had here; a compiler is
-' not rebuilt. Given options (such as -quiet) and a .tga path, as Make materials passes them, it
-' writes <name>.vtf into the matching folder under "materials" (the .tga's folder with
-' "materialsrc" replaced by "materials"): a VTF header (signature, version 7.2, the width and height
+' not rebuilt. Given options (such as -quiet), -game and the mod folder, and a .tga path, as Make
+' materials passes them, it refuses when the mod folder holds no gameinfo.txt, else writes
+' <name>.vtf into the matching folder under "materials" (the .tga's folder with "materialsrc"
+' replaced by "materials"): a VTF header (signature, version 7.2, the width and height
 ' from the .tga header) followed by the .tga's image bytes as they are, not converted.
 Module Program
 
@@ -9,6 +10,11 @@ Module Program
         Dim sTga As String = args.LastOrDefault(Function(a) Not a.StartsWith("-"))
         If sTga Is Nothing Then
             Console.Error.WriteLine("vtex: no .tga file given")
+            Return 1
+        End If
+        Dim iGame As Integer = Array.IndexOf(args, "-game")
+        If iGame < 0 OrElse iGame + 1 >= args.Length OrElse Not IO.File.Exists(IO.Path.Combine(args(iGame + 1), "gameinfo.txt")) Then
+            Console.Error.WriteLine("vtex: no -game folder holding gameinfo.txt given")
             Return 1
         End If
         Dim data() As Byte

@@ -81,7 +81,6 @@ Public Class ToolTests
         Dim typeName = Sub(sName As String) Answer(Sub() Main.MenuItem11.PerformClick(), Sub(f)
                                                                                             CType(f, TexturePath).TextBox1.Text = sName
                                                                                             Press("Ok")(f)
-                                                                                            If f.DialogResult = Windows.Forms.DialogResult.None Then f.DialogResult = Windows.Forms.DialogResult.Cancel
                                                                                         End Sub, Press("OK"))
         typeName("my.tex")
         Assert.Equal({"Insert Texture Folder Name", "Folder name contains one or more invalid characters."}, Seen)

@@ -7,14 +7,12 @@ Public Class About
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
-        RevisionLabel.Text = "Version " & "1.2 02 Feb 2005"
+        RevisionLabel.Text = "Version " & MAMainform.C_REVISION & " " & MAMainform.C_REVISIONDATE
     End Sub
 
     Private Sub AboutFormOkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutFormOkButton.Click
 
         Me.Close()
-        Dim version As Integer
-        version = CType("1.2", Integer)
     End Sub
 
     ''' <summary>

@@ -92,14 +92,13 @@ Public Class MAMainform
                     ' Keywords are matched as substrings, case-sensitive. The first branch that
                     ' matches wins, so the order of these tests matters.
                     If fullstring.IndexOf("enginetexture") <> -1 Then
-                        ' ChrW(61) is "=". The value is element 1, so any text after a second "="
-                        ' is dropped. A line with no "=" throws here. That lands in the Catch,
+                        ' The value is element 1, so any text after a second "=" is dropped. A line with no "=" throws here. That lands in the Catch,
                         ' which skips the rest of the file and adds the default engine textures to
                         ' any already read.
-                        splitstring = fullstring.Split(New Char() {Microsoft.VisualBasic.ChrW(61)})
+                        splitstring = fullstring.Split("="c)
                         gEngineTextures.Add(splitstring(1))
                     ElseIf fullstring.IndexOf("wadpath") <> -1 Then
-                        splitstring = fullstring.Split(New Char() {Microsoft.VisualBasic.ChrW(61)})
+                        splitstring = fullstring.Split("="c)
                         bLoaded = gWAD.LoadTexturesFromWAD(splitstring(1))
                         ' A WAD file that fails to load only produces a warning. The remaining
                         ' configuration lines are still read.
@@ -107,15 +106,15 @@ Public Class MAMainform
                             MsgBox("Cannot load WAD file " & splitstring(1) & vbCrLf & "Please remove it from the Options menu.", MsgBoxStyle.OKOnly, "MAPFool")
                         End If
                     ElseIf fullstring.IndexOf("vtexpath") <> -1 Then
-                        splitstring = fullstring.Split(New Char() {Microsoft.VisualBasic.ChrW(61)})
+                        splitstring = fullstring.Split("="c)
                         gVTEXPath = splitstring(1)
                     ElseIf fullstring.IndexOf("materialsrcpath") <> -1 Then
-                        splitstring = fullstring.Split(New Char() {Microsoft.VisualBasic.ChrW(61)})
+                        splitstring = fullstring.Split("="c)
                         gMaterialsrcPath = splitstring(1)
                     ElseIf fullstring.IndexOf("obsoletetexture") <> -1 Then
                         ' The format is obsoletetexture=old=new. For example,
                         ' "obsoletetexture=OLDWALL=walls/newwall" maps OLDWALL to walls/newwall.
-                        splitstring = fullstring.Split(New Char() {Microsoft.VisualBasic.ChrW(61)})
+                        splitstring = fullstring.Split("="c)
                         ' If an old name appears twice, the first pair wins.
                         If gObsoleteTextures.ContainsKey(splitstring(1)) = False Then gObsoleteTextures.Add(splitstring(1), splitstring(2))
                     End If
@@ -169,14 +168,14 @@ Public Class MAMainform
                 ' Text is split on CR only. The lines below strip the LF that follows each CR. For
                 ' example, "a" CR LF "b" gives "a" and "b". A trailing CRLF adds a final empty
                 ' element.
-                Dim splitString() As String = readString.Split(New Char() {Microsoft.VisualBasic.ChrW(13)})
+                Dim splitString() As String = readString.Split(ControlChars.Cr)
                 arrayLen = splitString.Length
                 ' The upper bound is arrayLen - 1, so the array holds exactly arrayLen lines.
                 ReDim gRawArray(arrayLen - 1)
                 For i = 0 To arrayLen - 1
-                    gRawArray(i) = splitString(i).Replace(Chr(13), "")
-                    gRawArray(i) = gRawArray(i).Replace(Chr(10), "")
-                    gRawArray(i) = gRawArray(i).Replace(Microsoft.VisualBasic.ChrW(13) & Microsoft.VisualBasic.ChrW(10), "")
+                    gRawArray(i) = splitString(i).Replace(vbCr, "")
+                    gRawArray(i) = gRawArray(i).Replace(vbLf, "")
+                    gRawArray(i) = gRawArray(i).Replace(vbCrLf, "")
                 Next
             Catch ex As Exception
                 MsgBox("Failed trying to open file. error reported: " & ex.Message, MsgBoxStyle.OKOnly, "MAPFool")
@@ -298,7 +297,6 @@ Public Class MAMainform
             enumerator.Reset()
             Do While enumerator.MoveNext()
                 objWriter.WriteLine("{")
-                foundEntity = New CMapEntity()
                 foundEntity = CType(enumerator.Value, CMapEntity)
 
                 'Loop - write out the entity properties
@@ -390,7 +388,7 @@ Public Class MAMainform
         For Each key In gObsoleteTextures.Keys
             ' The item text "old with "new"" is parsed back by splitting on " with " further
             ' below. Both formats must match. Hashtable order makes the list order arbitrary.
-            textureComposite = key & " with " & Chr(34) & gObsoleteTextures(key) & Chr(34)
+            textureComposite = key & " with " & ControlChars.Quote & gObsoleteTextures(key) & ControlChars.Quote
             convertdialog.CheckedListBox1.Items.Add(textureComposite, True)
         Next
 
@@ -721,7 +719,6 @@ Public Class MAMainform
         enumerator.Reset()
         Do While enumerator.MoveNext()
             MyStreamWriter.WriteLine("{")
-            foundEntity = New CMapEntity()
             foundEntity = CType(enumerator.Value, CMapEntity)
 
             'Loop - write out the entity properties
@@ -804,7 +801,6 @@ Public Class MAMainform
     Private Function SetSearchMode() As RichTextBoxFinds
 
         Dim SearchOptions As RichTextBoxFinds
-        Dim ReturnOptions As RichTextBoxFinds
 
         If CaseCheckBox.Checked Then
             SearchOptions = RichTextBoxFinds.MatchCase
@@ -817,8 +813,7 @@ Public Class MAMainform
         Else
             SearchOptions = SearchOptions Or RichTextBoxFinds.None
         End If
-        ReturnOptions = SearchOptions 'Returns the value specified by which boxes are checked true...
-        Return ReturnOptions
+        Return SearchOptions
     End Function
 
     Private Sub FindTextBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles FindTextBox.TextChanged
@@ -1359,7 +1354,6 @@ Public Class MAMainform
                 'Loop through the whole hash table, collecting the key (index) of each entity of this type.
                 'The removal is done afterwards so the enumeration is not disturbed.
                 iRemoveEntities = New ArrayList
-                TempEnt = New CMapEntity()
 
                 ' Keys are collected first and removed afterwards. Removing from a SortedList
                 ' while its Values are being enumerated throws InvalidOperationException.
@@ -1389,7 +1383,6 @@ Public Class MAMainform
                 'Loop through the whole hash table, collecting the key (index) of each entity of this type.
                 'The removal is done afterwards so the enumeration is not disturbed.
                 iRemoveEntities = New ArrayList
-                TempEnt = New CMapEntity()
 
                 For Each TempEnt In gHashMapEntities.Values
                     'Check if this entity is the same as the one we want to remove

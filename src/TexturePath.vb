@@ -30,9 +30,9 @@ Partial Class TexturePath
 				Else
 
 					sPath = sPath & "/"
-					' Value 1 is DialogResult.OK, and setting it closes the dialog. Read sPath
-					' only after OK, because rejected input still leaves it changed.
-					Me.DialogResult = 1
+					' Setting DialogResult.OK closes the dialog. Read sPath only after OK,
+					' because rejected input still leaves it changed.
+					Me.DialogResult = DialogResult.OK
 
 				End If
 			End If

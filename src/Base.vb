@@ -297,13 +297,13 @@ Module Base
         gHashPointClassNames.Clear()
         gHashBrushClassNames.Clear()
 
-        Dim iRewire As Integer
+        Dim iKey As Integer
         Dim tmpMapEntity As CMapEntity
         Dim tmpClassName As String
 
         'Parse only as needed to add the entity to the relevant classname hash, then pour that data into UI.
-        For Each iRewire In gHashMapEntities.Keys
-            tmpMapEntity = gHashMapEntities.Item(iRewire)
+        For Each iKey In gHashMapEntities.Keys
+            tmpMapEntity = gHashMapEntities.Item(iKey)
             tmpClassName = tmpMapEntity.GetClassName
 
             If tmpMapEntity.m_bIsPointEntity Then
@@ -346,31 +346,31 @@ Module Base
 
         Dim tmpMapEntityDef As New CMapEntity
 
-        Dim iAutoEnum As String
+        Dim sTexture As String
         Dim tmpTexArray As New ArrayList
         For Each i In gHashMapEntities.Keys
             tmpMapEntityDef = gHashMapEntities.Item(i)
             tmpTexArray = tmpMapEntityDef.GetAllTextures
-            For Each iAutoEnum In tmpTexArray
+            For Each sTexture In tmpTexArray
                 ' Names are lowercased and stored once each, so "WALL" and "wall" count as one
                 ' texture.
-                If Not gTextureNames.Contains(iAutoEnum.ToLower) Then gTextureNames.Add(iAutoEnum.ToLower)
+                If Not gTextureNames.Contains(sTexture.ToLower) Then gTextureNames.Add(sTexture.ToLower)
             Next
         Next
 
         'Then get the worldtextures.
         tmpTexArray = gWorldSpawn.GetAllTextures
-        For Each iAutoEnum In tmpTexArray
-            If Not gTextureNames.Contains(iAutoEnum.ToLower) Then gTextureNames.Add(iAutoEnum.ToLower)
+        For Each sTexture In tmpTexArray
+            If Not gTextureNames.Contains(sTexture.ToLower) Then gTextureNames.Add(sTexture.ToLower)
         Next
 
     End Sub
 
     Public Function IsEngineTexture(ByVal sTextureName As String) As Boolean
-        Dim iEngTex As String
-        For Each iEngTex In gEngineTextures
+        Dim sEngineTexture As String
+        For Each sEngineTexture In gEngineTextures
             ' Exact, case-sensitive match against the configured engine texture list.
-            If iEngTex = sTextureName Then Return True
+            If sEngineTexture = sTextureName Then Return True
         Next
         Return False
     End Function

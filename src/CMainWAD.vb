@@ -118,13 +118,13 @@ Public Class CMainWAD
 				'copy the palette: the bmp holds 4 bytes per entry, the tga takes the first 3
 				Do
 					tempByte = MaterialBinaryReader.ReadByte
-					Dim Blue1, Green1, Red1 As Byte
-					Blue1 = MaterialBinaryReader.ReadByte
-					Green1 = MaterialBinaryReader.ReadByte
-					Red1 = MaterialBinaryReader.ReadByte
+					Dim greenByte, redByte, reservedByte As Byte
+					greenByte = MaterialBinaryReader.ReadByte
+					redByte = MaterialBinaryReader.ReadByte
+					reservedByte = MaterialBinaryReader.ReadByte
 					BinaryOutStream.Write(tempByte)
-					BinaryOutStream.Write(Blue1)
-					BinaryOutStream.Write(Green1)
+					BinaryOutStream.Write(greenByte)
+					BinaryOutStream.Write(redByte)
 					ctr += 1
 				Loop While ctr <= 255
 				' write each pixel as a run of 1 (header byte 128 followed by the palette index)

@@ -214,13 +214,13 @@ Public Class makematerials
         If sPath = "" Then Exit Sub
         Dim TGAFilesArray() As String
         Try
-            TGAFilesArray = Directory.GetFiles((sPath), "*.tga")
+            TGAFilesArray = Directory.GetFiles(sPath, "*.tga")
         Catch ex As Exception
             MsgBox("Failed trying to read directory. error reported: " & ex.Message, , "MAPFool")
             Exit Sub
         End Try
         Dim ix As Integer
-        Dim inotelig As Integer = 0
+        Dim iNotEligible As Integer = 0
         Dim oFileStream As FileStream
         Dim oReader As BinaryReader
         Dim iWidth As Integer
@@ -229,7 +229,6 @@ Public Class makematerials
             GroupBox2.Text = "No files found in folder."
             Exit Sub
         End If
-        Dim clr As New Color
         For ix = 0 To TGAFilesArray.Length - 1
             Dim ifile As New FileInfo(TGAFilesArray(ix))
             Dim sFileName As String = ifile.Name
@@ -276,7 +275,7 @@ Public Class makematerials
                 iViewMain.ForeColor = Color.Red
                 iViewMain.Checked = False
                 EligibleTextBox.Items.Add(iViewMain)
-                inotelig += 1
+                iNotEligible += 1
             Else
                 Dim iViewMain As New ListViewItem
                 iViewMain.Text = sFileName
@@ -288,7 +287,7 @@ Public Class makematerials
                 TGAFiles.Add(TGAFilesArray(ix))
             End If
         Next
-        GroupBox2.Text = "Found " & TGAFilesArray.Length.ToString & " files, " & inotelig.ToString & " are wrong size:"
+        GroupBox2.Text = "Found " & TGAFilesArray.Length.ToString & " files, " & iNotEligible.ToString & " are wrong size:"
     End Sub
 
     ''' <summary>

@@ -130,7 +130,7 @@ Public Class statediagram
             'So at this point - we should have a list of all the entities and monsters
 
             iSequence = 1
-            Dim sAction, JUNK1, sTarget As String
+            Dim sAction, sKillTarget, sTarget As String
 
             ' Sequence numbers follow the order in which pivots were collected from
             ' gHashMapEntities.Values.
@@ -159,7 +159,7 @@ Public Class statediagram
                 sDelay = entity.GetPropertyValue("delay")
                 names = entity.GetPropertyValue("targetname")
                 targets = entity.GetPropertyValue("TriggerTarget")
-                JUNK1 = entity.GetPropertyValue("killtarget")
+                sKillTarget = entity.GetPropertyValue("killtarget")
                 sOrigin = entity.GetPropertyValue("origin")
                 sGlobalName = entity.GetPropertyValue("globalname")
 
@@ -197,9 +197,9 @@ Public Class statediagram
                     ADD(" fires ")
                     ADDBOLD(targets)
                 End If
-                If JUNK1 <> "" Then
+                If sKillTarget <> "" Then
                     ADD(" kills ")
-                    ADDBOLD(JUNK1)
+                    ADDBOLD(sKillTarget)
                 End If
                 If sDelay <> "" Then
                     ADD(" after " + sDelay + " seconds")
@@ -230,13 +230,11 @@ Public Class statediagram
                 Application.DoEvents()
                 If PleaseHold.bStop Then Throw mycancel
 
-                whereused = New CWhereUsed
                 whereused = CType(SequenceArray(ndx), CWhereUsed)
 
                 For Each iIndex In whereused.mEntityIndex
                     'through each entity in the sequence
 
-                    entity = New CMapEntity
                     entity = CType(MAMainform.gHashMapEntities(iIndex), CMapEntity)
                     sKey = entity.GetPropertyValue("targetname")
                     If statearray.ContainsKey(sKey) Then
@@ -310,7 +308,7 @@ Public Class statediagram
         Dim sKey As String
         Dim sData As String
         Dim sOrigin, sGlobalName As String
-        Dim OriginalTargetName As String
+        Dim sKillTarget As String
         Dim AlreadyThere As Boolean = False
 
         Dim iIndex As Integer
@@ -321,7 +319,7 @@ Public Class statediagram
         sMaster = entity.GetPropertyValue("master")
         targets = entity.GetPropertyValue("target")
         sKey = entity.GetPropertyValue("spawnflags")
-        OriginalTargetName = entity.GetPropertyValue("killtarget")
+        sKillTarget = entity.GetPropertyValue("killtarget")
         sGlobalName = entity.GetPropertyValue("globalname")
 
         ' A trigger_changetarget diagrammed earlier in the same sequence overrides this entity's
@@ -511,9 +509,9 @@ Public Class statediagram
 
                 End Select
 
-                If OriginalTargetName <> "" Then
+                If sKillTarget <> "" Then
                     ADD(" kills ")
-                    ADDBOLD(OriginalTargetName)
+                    ADDBOLD(sKillTarget)
                 End If
                 If delay <> "" Then
                     ADD(" after " + delay + " seconds")
@@ -547,9 +545,9 @@ Public Class statediagram
                     ADDBOLD(targets)
                 End If
 
-                If OriginalTargetName <> "" Then
+                If sKillTarget <> "" Then
                     ADD(" kills ")
-                    ADDBOLD(OriginalTargetName)
+                    ADDBOLD(sKillTarget)
                 End If
 
                 If DelayBeforeSequences <> "" Then
@@ -596,9 +594,9 @@ Public Class statediagram
                     ADDBOLD(NewTargetName)
                 End If
 
-                If OriginalTargetName <> "" Then
+                If sKillTarget <> "" Then
                     ADD(" kills ")
-                    ADDBOLD(OriginalTargetName)
+                    ADDBOLD(sKillTarget)
                 End If
 
                 If changeFinishedDelay <> "" Then
@@ -695,9 +693,9 @@ Public Class statediagram
 
                 End If
 
-                If OriginalTargetName <> "" Then
+                If sKillTarget <> "" Then
                     ADD(" kills ")
-                    ADDBOLD(OriginalTargetName)
+                    ADDBOLD(sKillTarget)
                 End If
 
                 If singledelay <> "" Then
@@ -813,14 +811,12 @@ Public Class statediagram
         If sEntityName = "" Then Exit Sub
 
         Dim mylist As ArrayList
-        mylist = New ArrayList
         Dim item As CMapEntity
         ' This sub will handle most entities
         mylist = Base.GetAllEntitiesByName(sEntityName)
 
         ' One name can match several entities; each is diagrammed at the same level.
         If Not mylist Is Nothing Then
-            item = New CMapEntity
             For Each item In mylist
                 DiagramEntity(item, iIndentLevel)
             Next
@@ -835,7 +831,6 @@ Public Class statediagram
         End If
         If sGlobalState = "" Then Exit Sub
 
-        entity = New CMapEntity
         ' Scans every map entity on each call.
         For Each entity In MAMainform.gHashMapEntities.Values
             If entity.GetPropertyValue("globalstate") = sGlobalState And entity.GetClassName = "multisource" Then

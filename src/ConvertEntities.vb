@@ -47,8 +47,8 @@ Public Class ConvertEntities
         xFormOpen.Text = "Enter Texture Names"
 
         If xFormOpen.ShowDialog() = DialogResult.OK Then
-            xSegment1 = xFormOpen.KeyNameTextBox.Text.ToString
-            xSegment2 = xFormOpen.KeyValueTextBox.Text.ToString
+            xSegment1 = xFormOpen.KeyNameTextBox.Text
+            xSegment2 = xFormOpen.KeyValueTextBox.Text
 
             ' Both names are required; an old name that already exists is silently ignored.
             If Not xSegment1 = "" And Not xSegment2 = "" Then

@@ -66,7 +66,7 @@ Public Class ExportTGA
 				If MAMainform.gWAD.SaveTGA(sTexName, TGAFullPathAndFileName) = True Then
 					iNumWritten += 1
 					' This is the percent of all names written so far, so 3 of 12 gives 25.
-					ProgressBar1.Value = CType(CType(iNumWritten, Double) / CType(iTotalTexCount, Double) * 100, Integer)
+					ProgressBar1.Value = CInt(iNumWritten / iTotalTexCount * 100)
 				End If
 			End If
 

@@ -1268,8 +1268,7 @@ Public Class MAMainform
                 MsgBox("You must load .wad files under options first.", MsgBoxStyle.OKOnly, "MAPFool")
                 Exit Sub
             End If
-            ' This is the same test as gFileName = "".
-            If Not gFileName <> "" Then
+            If gFileName = "" Then
                 MsgBox("You must load a .map file first.", MsgBoxStyle.OKOnly, "MAPFool")
                 Exit Sub
             End If
@@ -1548,7 +1547,7 @@ Public Class MAMainform
                 MsgBox("You must load .wad files under options first.", MsgBoxStyle.OKOnly, "MAPFool")
                 Exit Sub
             End If
-            If Not gFileName <> "" Then
+            If gFileName = "" Then
                 MsgBox("You must load a .map file first.", MsgBoxStyle.OKOnly, "MAPFool")
                 Exit Sub
             End If

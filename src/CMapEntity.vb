@@ -119,8 +119,6 @@ Public Class CMapEntity
         Dim i As Integer = 0
         Dim iMax As Integer = m_PropertyNames.Count
 
-        Dim sTempString As String = ""
-
         For i = 0 To iMax - 1
             ' Returns "" when there is no "classname" key.
             If m_PropertyNames(i) = "classname" Then
@@ -128,7 +126,7 @@ Public Class CMapEntity
             End If
         Next
 
-        Return sTempString
+        Return ""
     End Function
 
     '   given in a key returns its value

@@ -92,9 +92,9 @@ Public Class MAMainform
                     ' Keywords are matched as substrings, case-sensitive. The first branch that
                     ' matches wins, so the order of these tests matters.
                     If fullstring.IndexOf("enginetexture") <> -1 Then
-                        ' The value is element 1, so any text after a second "=" is dropped. A line with no "=" throws here. That lands in the Catch,
-                        ' which skips the rest of the file and adds the default engine textures to
-                        ' any already read.
+                        ' The value is element 1, so any text after a second "=" is dropped. A
+                        ' line with no "=" throws here. That lands in the Catch, which skips the
+                        ' rest of the file and adds the default engine textures to any already read.
                         splitstring = fullstring.Split("="c)
                         gEngineTextures.Add(splitstring(1))
                     ElseIf fullstring.IndexOf("wadpath") <> -1 Then

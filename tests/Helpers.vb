@@ -70,6 +70,14 @@ Public Module Helpers
         Return Sub(f) FindAll(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Function
 
+    ''' <summary>Types the name into the Texture Folder Name dialog and presses Ok.</summary>
+    Public Function TypeFolder(ByVal sName As String) As Action(Of Form)
+        Return Sub(f)
+                   CType(f, TexturePath).TextBox1.Text = sName
+                   Press("Ok")(f)
+               End Sub
+    End Function
+
     ''' <summary>Answers an open or save file dialog with the given path.</summary>
     Public Function PickFile(ByVal path As String) As Action(Of Form)
         Return Sub(f)

@@ -53,10 +53,7 @@ Public Class MapTests
         Assert.Equal(0, gWorldSpawn.BrushCount)
         Assert.Equal(0, Main.WorldTextureListBox.Items.Count)
         ' The emptied worldspawn has no keys; the preview still builds.
-        Answer(Sub() Main.MenuItem11.PerformClick(), Sub(f)
-                                                         CType(f, TexturePath).TextBox1.Text = "tex"
-                                                         Press("Ok")(f)
-                                                     End Sub)
+        Answer(Sub() Main.MenuItem11.PerformClick(), TypeFolder("tex"))
         Assert.Contains("-Added 'tex/'", Main.PreviewFileTextBox.Text)
     End Sub
 
@@ -64,10 +61,7 @@ Public Class MapTests
     Public Sub SaveAsWritesHeadersNotesWorldAndEntitiesThatOpenAgain()
         Dim sFolder As String = Start(Cfg, "enginetexture=SKY", "enginetexture=CLIP")
         OpenMap(sFolder, SampleMap)
-        Answer(Sub() Main.MenuItem11.PerformClick(), Sub(f)
-                                                         CType(f, TexturePath).TextBox1.Text = "mytex"
-                                                         Press("Ok")(f)
-                                                     End Sub)
+        Answer(Sub() Main.MenuItem11.PerformClick(), TypeFolder("mytex"))
         Dim sSaved As String = IO.Path.Combine(sFolder, "saved.map")
         Answer(Sub() Main.mnuSaveAs.PerformClick(), PickFile(sSaved))
 

@@ -78,10 +78,7 @@ Public Class ToolTests
     Public Sub TextureFolderNameIsPrependedToNonEngineTexturesWithoutPathAndRemoved()
         Dim sFolder As String = Start(Cfg, "enginetexture=SKY")
         OpenMap(sFolder, SampleMap.Replace("FLOOR", "walls/FLOOR"))
-        Dim typeName = Sub(sName As String) Answer(Sub() Main.MenuItem11.PerformClick(), Sub(f)
-                                                                                            CType(f, TexturePath).TextBox1.Text = sName
-                                                                                            Press("Ok")(f)
-                                                                                        End Sub, Press("OK"))
+        Dim typeName = Sub(sName As String) Answer(Sub() Main.MenuItem11.PerformClick(), TypeFolder(sName), Press("OK"))
         typeName("my.tex")
         Assert.Equal({"Insert Texture Folder Name", "Folder name contains one or more invalid characters."}, Seen)
         Assert.False(Main.MenuItem12.Enabled)
